@@ -518,6 +518,11 @@ Public Class DI5_ToolBar
 		' Set control suspension
 		Me.picContainer.SuspendLayout()
 
+		' Hide every control of the last load; those of the buttons shown now are made visible again
+		For Each oControl As Control In Me.picContainer.Controls
+			oControl.Visible = False
+		Next
+
 		' Create buttons
 		For iLoop = 1 To moButtons.TotalButtons()
 			' Get the button type we need to add
@@ -936,8 +941,9 @@ Public Class DI5_ToolBar
 			If bShowTextAsToolTip Then
 				iTextWidth = miButtonWidth
 			Else
-				' Measured from an auto-sized label that is never shown and is disposed below.
-				iTextWidth = oLabel.Width
+				' Measured from an auto-sized label that is never shown and is disposed below; its
+				' preferred width is the text's width even without a parent.
+				iTextWidth = oLabel.PreferredWidth
 			End If
 		End If
 

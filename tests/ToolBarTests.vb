@@ -33,6 +33,41 @@ Public Class ToolBarTests
     End Sub
 
     <Fact>
+    Public Sub PerButtonSettingsApplyAtTheNextLoad()
+        Dim oToolBar = Listen(LoadBar(ToolBarType.DATA_ADMIN))
+
+        oToolBar.diMet_ButtonsShow(ButtonTypes.TLB_EDIT, False)
+        oToolBar.diMet_ButtonsLocation(ButtonTypes.TLB_NEW, 12)
+        oToolBar.diMet_ButtonsText(ButtonTypes.TLB_SAVE, "Store")
+        oToolBar.diMet_ButtonsEnable(ButtonTypes.TLB_DELETE, False)
+        oToolBar.diMet_SeperatorAfter(ButtonTypes.TLB_SAVE)
+        oToolBar.diMet_CheckBox(ButtonTypes.TLB_SORT)
+        oToolBar.diMet_LoadToolBarButtons()
+
+        Assert.Equal("cmdSave | cmdDelete cmdInfo | cmdSort cmdDock | cmdPrint cmdImport cmdExport | cmdSearch txtSearch cmdNew", Layout(oToolBar))
+        Assert.Equal("Store", ToolTipOf(oToolBar, "cmdSave"))
+        Assert.False(Part(oToolBar, "cmdDelete").Enabled)
+        Raise(Part(oToolBar, "cmdNew"), "OnClick", EventArgs.Empty)
+        Raise(Part(oToolBar, "cmdSort"), "OnClick", EventArgs.Empty)
+        Assert.Equal({12, 6}, moReported)
+        Assert.True(oToolBar.diprop_Checked(ButtonTypes.TLB_SORT))
+    End Sub
+
+    <Fact>
+    Public Sub TextOrToolTip()
+        Dim oText = LoadBar(ToolBarType.DATA_ADMIN, Sub(oBar) oBar.diprop_ShowToolTips = False)
+        Dim oInfo = Part(oText, "cmdInfo")
+        Assert.Equal("Information", oInfo.Text)
+        Assert.InRange(oInfo.Width, TextRenderer.MeasureText("Information", oInfo.Font, Size.Empty, TextFormatFlags.NoPadding).Width, 200)
+        Assert.InRange(Part(oText, "cmdNew").Width, TextRenderer.MeasureText("New", oInfo.Font, Size.Empty, TextFormatFlags.NoPadding).Width, oInfo.Width - 1)
+
+        Dim oToolTips = LoadBar(ToolBarType.DATA_ADMIN)
+        Assert.Equal("", Part(oToolTips, "cmdInfo").Text)
+        Assert.Equal(25, Part(oToolTips, "cmdInfo").Width)
+        Assert.Equal("Information", ToolTipOf(oToolTips, "cmdInfo"))
+    End Sub
+
+    <Fact>
     Public Sub ButtonDefinitions()
         Dim oButtons As New clsButtons()
         Dim oFirst = oButtons.AddButton("cmdFirst", ButtonTypes.TLB_NEW, True, 1, "First", "first", True, False)
