@@ -246,9 +246,9 @@ Public Class DI5_ToolBar
 						.GetButton(ButtonTypes.TLB_SEARCH).but_Loc = 11
 					End With
 					With moButtons
-						' Separator flags are only set True in this case, so a flag left by an
-						' earlier bar type or by diMet_SeperatorAfter stays on. USER_INTERFACE is
-						' the only case that clears any, and only for Sort and Filter.
+						' Separator flags are only set True in this case, so a flag left by
+						' diMet_SeperatorAfter stays on. USER_INTERFACE clears the ones set here
+						' that it does not use.
 						.GetButton(ButtonTypes.TLB_INFORMATION).but_Seperator = True
 
 						.GetButton(ButtonTypes.TLB_EXPORT).but_Seperator = True
@@ -285,6 +285,7 @@ Public Class DI5_ToolBar
 					End With
 					With moButtons
 						.GetButton(ButtonTypes.TLB_EXPORT).but_Seperator = True
+						.GetButton(ButtonTypes.TLB_INFORMATION).but_Seperator = False
 						.GetButton(ButtonTypes.TLB_SORT).but_Seperator = False
 						.GetButton(ButtonTypes.TLB_FILTER).but_Seperator = False
 					End With
