@@ -349,10 +349,11 @@ Public Class DI5_ToolBar
 						.GetButton(ButtonTypes.TLB_MAP_FULL_SCREEN).but_Loc = 23
 					End With
 
-					' Only the flag is cleared; miButtonHeight and miButtonWidth keep the values
-					' from the last diprop_BigToolBar set. Setting diprop_BigToolBar after
+					' The mapping bar uses small buttons. Setting diprop_BigToolBar after
 					' choosing this bar type turns big buttons back on.
 					mbBig = False
+					miButtonHeight = BUTON_HEIGHT_SMALL
+					miButtonWidth = BUTON_WIDTH_SMALL
 					With moButtons
 						.GetButton(ButtonTypes.TLB_MAP_FULL_SCREEN).but_Seperator = True
 						.GetButton(ButtonTypes.TLB_MAP_HIDE_PANEL).but_Seperator = True
@@ -380,7 +381,7 @@ Public Class DI5_ToolBar
 			moButtons.GetButton(eButtonType).but_Checked = bValue
 
 			' Redraws only when the button control already exists in picContainer; before the
-			' first load, only the flag changes.
+			' first load, only the flag changes and the load draws it.
 			ChangeCheckedState(moButtons.GetButton(eButtonType).but_Name, bValue)
 		End Set
 	End Property
@@ -690,6 +691,8 @@ Public Class DI5_ToolBar
 
 		' Set button colors
 		SetColors(oButton)
+		' A checked button keeps its checked look through a reload
+		If oBut.but_Checked Then ToggleButton(oButton, True)
 
 		' Define if we should show the text as a tooltip or not
 		If bShowTextAsToolTip Then
@@ -820,10 +823,8 @@ Public Class DI5_ToolBar
 			.Parent = Me.picContainer
 			.Visible = True
 			.Text = msSearchValue
-			' The Tag is always 11, so pressing Enter in the box reports 11 whatever location the
-			' search button has. In DATA_ADMIN the search button is also at 11; in USER_INTERFACE
-			' it is at 9.
-			.Tag = 11
+			' Pressing Enter in the box reports the search button's location.
+			.Tag = oTextButton.but_Loc
 			' The width is fixed at 200 pixels and is not taken from the search button.
 			.Width = 200
 			.Left = oButton.Left + oButton.Width + miHorizontalSpacing

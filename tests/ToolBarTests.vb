@@ -82,6 +82,8 @@ Public Class ToolBarTests
 
         oToolBar.diprop_Checked(ButtonTypes.TLB_MAP_ZOOM_IN) = True
         Assert.True(CType(Part(oToolBar, "lblMapZI"), DI5_HoverGradientButton).BorderNormal)
+        oToolBar.diMet_LoadToolBarButtons()
+        Assert.True(CType(Part(oToolBar, "lblMapZI"), DI5_HoverGradientButton).BorderNormal)
     End Sub
 
     <Fact>
@@ -209,13 +211,13 @@ Public Class ToolBarTests
     End Sub
 
     <Fact>
-    Public Sub SearchBoxReports11WhereTheSearchButtonStandsElsewhere()
+    Public Sub SearchBoxReportsTheSearchButtonsLocationWhereverItStands()
         Dim oToolBar = Listen(LoadBar(ToolBarType.USER_INTERFACE))
 
         Raise(Part(oToolBar, "cmdSearch"), "OnClick", EventArgs.Empty)
         Raise(Part(oToolBar, "txtSearch"), "OnKeyUp", New KeyEventArgs(Keys.Enter))
 
-        Assert.Equal({9, 11}, moReported)
+        Assert.Equal({9, 9}, moReported)
     End Sub
 
 End Class
