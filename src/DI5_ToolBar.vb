@@ -351,9 +351,7 @@ Public Class DI5_ToolBar
 
 					' The mapping bar uses small buttons. Setting diprop_BigToolBar after
 					' choosing this bar type turns big buttons back on.
-					mbBig = False
-					miButtonHeight = BUTON_HEIGHT_SMALL
-					miButtonWidth = BUTON_WIDTH_SMALL
+					diprop_BigToolBar = False
 					With moButtons
 						.GetButton(ButtonTypes.TLB_MAP_FULL_SCREEN).but_Seperator = True
 						.GetButton(ButtonTypes.TLB_MAP_HIDE_PANEL).but_Seperator = True
