@@ -169,9 +169,7 @@ Public Class clsButton
 
     Public Property but_Name() As String
         Get
-            Dim sName As String
-            sName = msButtonName
-            Return sName
+            Return msButtonName
         End Get
         Set(ByVal Value As String)
             msButtonName = Value
@@ -179,11 +177,7 @@ Public Class clsButton
     End Property
     Public Property but_Type() As ButtonTypes
         Get
-            Dim eButType As ButtonTypes
-
-            eButType = meButtonType
-            Return eButType
-
+            Return meButtonType
         End Get
         Set(ByVal Value As ButtonTypes)
             meButtonType = Value
@@ -191,10 +185,7 @@ Public Class clsButton
     End Property
     Public Property but_Show() As Boolean
         Get
-            Dim bButShow As Boolean
-            bButShow = mbButtonShow
-            Return bButShow
-
+            Return mbButtonShow
         End Get
         Set(ByVal Value As Boolean)
             mbButtonShow = Value
@@ -202,9 +193,7 @@ Public Class clsButton
     End Property
     Public Property but_Text() As String
         Get
-            Dim sButText As String
-            sButText = msButtonText
-            Return sButText
+            Return msButtonText
         End Get
         Set(ByVal Value As String)
             msButtonText = Value
@@ -212,9 +201,7 @@ Public Class clsButton
     End Property
     Public Property but_Loc() As Integer
         Get
-            Dim iButLoc As Integer
-            iButLoc = miButtonLoc
-            Return iButLoc
+            Return miButtonLoc
         End Get
         Set(ByVal Value As Integer)
             miButtonLoc = Value
@@ -222,9 +209,7 @@ Public Class clsButton
     End Property
     Public Property but_Enabled() As Boolean
         Get
-            Dim bButEnabled As Boolean
-            bButEnabled = mbButtonEnabled
-            Return bButEnabled
+            Return mbButtonEnabled
         End Get
         Set(ByVal Value As Boolean)
             mbButtonEnabled = Value
@@ -232,9 +217,7 @@ Public Class clsButton
     End Property
     Public Property but_Seperator() As Boolean
         Get
-            Dim bButSeperator As Boolean
-            bButSeperator = mbButtonSeperator
-            Return bButSeperator
+            Return mbButtonSeperator
         End Get
         Set(ByVal Value As Boolean)
             mbButtonSeperator = Value
@@ -242,9 +225,7 @@ Public Class clsButton
     End Property
     Public Property but_CheckBox() As Boolean
         Get
-            Dim bButCheckBox As Boolean
-            bButCheckBox = mbButtonCheckBox
-            Return bButCheckBox
+            Return mbButtonCheckBox
         End Get
         Set(ByVal Value As Boolean)
             mbButtonCheckBox = Value
@@ -252,9 +233,7 @@ Public Class clsButton
     End Property
     Public Property but_Checked() As Boolean
         Get
-            Dim bButChecked As Boolean
-            bButChecked = mbButtonChecked
-            Return bButChecked
+            Return mbButtonChecked
         End Get
         Set(ByVal Value As Boolean)
             mbButtonChecked = Value
@@ -262,9 +241,7 @@ Public Class clsButton
     End Property
     Public Property but_Image() As String
         Get
-            Dim sButtonImage As String
-            sButtonImage = msButtonImage
-            Return sButtonImage
+            Return msButtonImage
         End Get
         Set(ByVal Value As String)
             msButtonImage = Value
@@ -272,9 +249,7 @@ Public Class clsButton
     End Property
     Public Property but_Image_BN() As String
         Get
-            Dim sButtonImage As String
-            sButtonImage = msButImg_BN
-            Return sButtonImage
+            Return msButImg_BN
         End Get
         Set(ByVal Value As String)
             msButImg_BN = Value
@@ -282,9 +257,7 @@ Public Class clsButton
     End Property
     Public Property but_Image_BD() As String
         Get
-            Dim sButtonImage As String
-            sButtonImage = msButImg_BD
-            Return sButtonImage
+            Return msButImg_BD
         End Get
         Set(ByVal Value As String)
             msButImg_BD = Value
@@ -292,9 +265,7 @@ Public Class clsButton
     End Property
     Public Property but_Image_SN() As String
         Get
-            Dim sButtonImage As String
-            sButtonImage = msButImg_SN
-            Return sButtonImage
+            Return msButImg_SN
         End Get
         Set(ByVal Value As String)
             msButImg_SN = Value
@@ -302,9 +273,7 @@ Public Class clsButton
     End Property
     Public Property but_Image_SD() As String
         Get
-            Dim sButtonImage As String
-            sButtonImage = msButImg_SD
-            Return sButtonImage
+            Return msButImg_SD
         End Get
         Set(ByVal Value As String)
             msButImg_SD = Value
