@@ -468,7 +468,7 @@ Public Class DI5_ToolBar
 			' If we clicked the search button, give focus to the search text field
 			' so we can immediately type in our search without having to click in the
 			' box beforehand
-			If CType(sender, DI5_HoverGradientButton).Name.ToLower() = "cmdsearch" Then oSearchBox.Focus()
+			If oButton.Name.ToLower() = "cmdsearch" Then oSearchBox.Focus()
 		End If
 
 		' Raise event to user interface to decide what should happen with this button
@@ -836,8 +836,7 @@ Public Class DI5_ToolBar
 			If mbRTL Then .RightToLeft = RightToLeft.Yes
 		End With
 
-		oButton = oTextBox
-		Return oButton
+		Return oTextBox
 	End Function
 
 	''' <summary>
@@ -929,7 +928,6 @@ Public Class DI5_ToolBar
 		With oLabel
 			.AutoSize = True
 			.Text = sText
-			.AutoSize = True
 			.ResumeLayout()
 		End With
 

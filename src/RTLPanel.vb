@@ -37,8 +37,7 @@ Public Class RTLPanel
 
     Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
         Get
-            Dim cp As CreateParams = New CreateParams
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             ' Left unmirrored in the designer so the panel is laid out normally at design time.
             If Mirrored AndAlso Not Me.DesignMode Then
                 cp.ExStyle = cp.ExStyle Or WS_EX_LAYOUTRTL Or WS_EX_NOINHERITLAYOUT
