@@ -33,7 +33,7 @@ Public Class DI5_ToolBar
 	' Colour Background of control
 	Private moBackColor As Color = Color.Gray
 	' Define horizontal spacing between buttons
-	Private miHorizontalSpacing As Integer = IMG_INDEX_INFO
+	Private miHorizontalSpacing As Integer = 10
 	' Set RTL property of buttons
 	Private mbRTL As Boolean = False
 	' Define if big buttons or not
