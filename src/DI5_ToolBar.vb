@@ -885,11 +885,11 @@ Public Class DI5_ToolBar
 	''' <summary>
 	''' Sets the colours that define the toolbar buttons
 	''' </summary>
-	''' <param name="oReferenceButton"></param>
+	''' <param name="oButton"></param>
 	''' <remarks>Currently, the colour sceme is hard coded, maybe
 	''' there is scope to add this to a user selected basis?</remarks>
-	Private Sub SetColors(ByVal oReferenceButton As DI5_HoverGradientButton)
-		With oReferenceButton
+	Private Sub SetColors(ByVal oButton As DI5_HoverGradientButton)
+		With oButton
 			.BorderNormal = False
 			.BorderHover = True
 			.BorderSelected = True
