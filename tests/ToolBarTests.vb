@@ -1,4 +1,4 @@
-' One test for each job of the control, then the rules that the jobs rest on.
+' One test for each use that a host makes of the control, then the rules those uses rest on.
 Public Class ToolBarTests
     Implements IDisposable
 
